@@ -1,0 +1,21 @@
+using System.Runtime.InteropServices;
+using System.Runtime.InteropServices.ComTypes;
+namespace ChilkatZip2Lib
+{
+	[ClassInterface(ClassInterfaceType.None)]
+	[TypeLibType(TypeLibTypeFlags.FHidden)]
+	 public sealed class _IChilkatRarEntryEvents_SinkHelper : _IChilkatRarEntryEvents
+	{
+		/// <summary>
+		/// Starts at 0, and nothing in this class sets it to anything else.
+		/// </summary>
+		public int m_dwCookie;
+		
+		internal _IChilkatRarEntryEvents_SinkHelper()
+		{
+			m_dwCookie = 0;
+		}
+		
+	}
+	
+}
