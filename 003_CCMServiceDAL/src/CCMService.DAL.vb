@@ -175,7 +175,7 @@ Public Class CCMConnection
     End Function
 
     ''' <summary>
-    ''' Returns the table with a success flag. A closed connection still reports True with an empty
+    ''' Returns the table with a success flag. A closed connection reports False with an empty
     ''' table. On success gcMessage becomes "99~" plus the row count, e.g. "99~42".
     ''' </summary>
     Public Function LD_DataTable(p_SQL As String) As Tuple(Of Data.DataTable, Boolean)
@@ -189,7 +189,7 @@ Public Class CCMConnection
                 gcMessage = "99~" & dTable.Rows.Count.ToString
                 Return New Tuple(Of Data.DataTable, Boolean)(dTable, True)
             Else
-                Return New Tuple(Of Data.DataTable, Boolean)(dTable, True)
+                Return New Tuple(Of Data.DataTable, Boolean)(dTable, False)
             End If
 
         Catch ex As Exception
@@ -401,8 +401,8 @@ Public Class CCMConnection
                             Return "99"
                         Else
                             Dim lcRetString As String = String.Empty
+                            loTran.Commit()
                             For LP = 0 To CursorPosition.Length - 1
-                                loTran.Commit()
                                 lcRetString += .Parameters(CursorPosition(LP)).Value.ToString
                             Next
                             Return lcRetString
@@ -498,8 +498,8 @@ Public Class CCMConnection
 
     ''' <summary>
     ''' Runs the procedure and then, on success, fills the DataSet from each "query¥tableName" entry
-    ''' of p_TempTables on the same connection. Status goes into gcMessage. A rollback returns
-    ''' Nothing rather than a tuple, and an exception returns a tuple holding Nothing and False.
+    ''' of p_TempTables on the same connection. Status goes into gcMessage. A rollback, an invalid
+    ''' mode and an exception return a tuple holding Nothing and False.
     ''' </summary>
     Public Function LD_ExecProcedureTemp(ByVal p_SPName As String, ByVal p_Parameter As ArrayList, ByVal p_CalledFrom As Long, ByVal p_TempTables As ArrayList) As Tuple(Of DataSet, Boolean)
         Dim Sp() As String
@@ -571,12 +571,12 @@ Public Class CCMConnection
                             Else
                                 loTran.Rollback()
                                 gcMessage = .Parameters(0).Value.ToString
-                                Return Nothing
+                                Return New Tuple(Of DataSet, Boolean)(Nothing, False)
                             End If
                         Else
                             loTran.Rollback()
                             gcMessage = .Parameters(0).Value.ToString
-                            Return Nothing
+                            Return New Tuple(Of DataSet, Boolean)(Nothing, False)
                         End If
                     ElseIf p_CalledFrom = 2 Then
                         If .Parameters(0).Value.ToString.Substring(0, 2).ToUpper = "OK" Then
@@ -591,11 +591,11 @@ Public Class CCMConnection
                         Else
                             loTran.Rollback()
                             gcMessage = .Parameters(0).Value.ToString
-                            Return Nothing
+                            Return New Tuple(Of DataSet, Boolean)(Nothing, False)
                         End If
                     Else
                         gcMessage = "01Invalid Parameter Passed"
-                        Return Nothing
+                        Return New Tuple(Of DataSet, Boolean)(Nothing, False)
                     End If
                 End With
             End If
