@@ -23,7 +23,7 @@ Public Class XMLOperation
                                         Optional pcXmlFileName As String = "", _
                                         Optional ByVal pDataType As DataType = DataType.DataTable) As Tuple(Of String, Boolean)
 
-        pcXmlFileName = IIf(pcXmlFileName.Equals(String.Empty), Guid.NewGuid, pcXmlFileName)
+        pcXmlFileName = IIf(pcXmlFileName.Equals(String.Empty), Guid.NewGuid.ToString, pcXmlFileName)
         Dim lcFullFilePath As String = System.IO.Path.Combine(XmlDirectory, pcXmlFileName)
 
         Dim myItem As Object = Nothing
@@ -36,6 +36,7 @@ Public Class XMLOperation
         End If
 
         pcErrorMsg = Connection.gcMessage
+        If pDataType = DataType.Dataset Then Return New Tuple(Of String, Boolean)(WriteDataSetAsXml(myItem.Item1, pcXmlFileName).Item1, myItem.Item2)
         dtData = myItem.Item1
         dtData.TableName = Archive.FileNameWithoutExten(pcXmlFileName)
         ChangeDateTimeFormat(dtData)
@@ -98,7 +99,7 @@ End Class
     End Sub
 
     Private Sub OnInitialise(ByVal pcZipFileName As String)
-        ZipFileName = IIf(String.IsNullOrEmpty(pcZipFileName), Guid.NewGuid, pcZipFileName)
+        ZipFileName = IIf(String.IsNullOrEmpty(pcZipFileName), Guid.NewGuid.ToString, pcZipFileName)
     End Sub
 
 End Class

@@ -1,4 +1,3 @@
-Imports System.IO
 Imports CCMService.DAL
 
 Public Class CCMConnectionTests
