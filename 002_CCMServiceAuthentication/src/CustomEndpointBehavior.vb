@@ -18,7 +18,7 @@ Public Class CustomEndpointBehavior
 
     End Sub
     Public Sub ApplyClientBehavior(ByVal endpoint As ServiceEndpoint, ByVal clientRuntime As ClientRuntime) Implements IEndpointBehavior.ApplyClientBehavior
-        clientRuntime.ClientMessageInspectors.Add(New CustomMessageInspector(Me.UserTok))
+        clientRuntime.MessageInspectors.Add(New CustomMessageInspector(Me.UserTok))
     End Sub
     Public Sub ApplyDispatchBehavior(ByVal endpoint As ServiceEndpoint, ByVal endpointDispatcher As EndpointDispatcher) Implements IEndpointBehavior.ApplyDispatchBehavior
 
