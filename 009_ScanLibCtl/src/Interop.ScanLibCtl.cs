@@ -229,6 +229,14 @@ namespace ScanLibCtl {
         [System.Runtime.InteropServices.DispIdAttribute(-552)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         public virtual extern void AboutBox();
+        
+        public virtual extern event _DImgScanEvents_ScanStartedEventHandler ScanStarted;
+        
+        public virtual extern event _DImgScanEvents_ScanDoneEventHandler ScanDone;
+        
+        public virtual extern event _DImgScanEvents_PageDoneEventHandler PageDone;
+        
+        public virtual extern event _DImgScanEvents_ScanUIDoneEventHandler ScanUIDone;
     }
     
     /// <summary>
@@ -753,7 +761,7 @@ namespace ScanLibCtl {
         }
         
         public void Dispose() {
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             System.GC.SuppressFinalize(this);
         }
     }

@@ -1,0 +1,34 @@
+using System;
+using System.Runtime.InteropServices;
+
+namespace AdminLibCtl
+{
+	/// <summary>
+	/// The admin control's event interface, whose IID its provider asks the connection point for.
+	/// The control raises no events.
+	/// </summary>
+	[ComImport]
+	[Guid("009541A2-3B81-101C-92F3-040224009C02")]
+	[TypeLibType(4096)]
+	[InterfaceType(2)]
+	public interface _DImgAdminEvents
+	{
+	}
+
+	[ComEventInterface(typeof(_DImgAdminEvents), typeof(_DImgAdminEvents_EventProvider))]
+	[TypeLibType(16)]
+	[ComVisible(false)]
+	public interface _DImgAdminEvents_Event
+	{
+	}
+
+	/// <summary>
+	/// The coclass interface: its default interface's IID, created as ImgAdminClass.
+	/// </summary>
+	[ComImport]
+	[Guid("009541A1-3B81-101C-92F3-040224009C02")]
+	[CoClass(typeof(ImgAdminClass))]
+	public interface ImgAdmin : _DImgAdmin, _DImgAdminEvents_Event
+	{
+	}
+}
