@@ -847,7 +847,7 @@ namespace ChilkatZip2Lib
 
 		public void Dispose()
 		{
-			this.Finalize();
+			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
 			// Suppressing finalization after the cleanup above keeps the finalizer from repeating
 			// it.
 			System.GC.SuppressFinalize(this);
