@@ -36,6 +36,24 @@ public class ImgAnnToolClass : _DImgAnnTool, ImgAnnTool, _DImgAnnToolEvents_Even
     [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
     [DispId(-552)]
     extern public virtual void AboutBox () ;
+
+    extern public virtual event _DImgAnnToolEvents_ClickEventHandler Click ;
+
+    extern public virtual event _DImgAnnToolEvents_MouseDownEventHandler MouseDown ;
+
+    extern public virtual event _DImgAnnToolEvents_MouseMoveEventHandler MouseMove ;
+
+    extern public virtual event _DImgAnnToolEvents_MouseUpEventHandler MouseUp ;
+
+    extern public virtual event _DImgAnnToolEvents_KeyDownEventHandler KeyDown ;
+
+    extern public virtual event _DImgAnnToolEvents_KeyPressEventHandler KeyPress ;
+
+    extern public virtual event _DImgAnnToolEvents_KeyUpEventHandler KeyUp ;
+
+    extern public virtual event _DImgAnnToolEvents_ErrorEventHandler Error ;
+
+    extern public virtual event _DImgAnnToolEvents_ReadyStateChangeEventHandler ReadyStateChange ;
 }
 
 }

@@ -691,7 +691,7 @@ internal sealed partial class _DImgAnnToolEvents_EventProvider : _DImgAnnToolEve
     /// </summary>
     public void Dispose ()
     {
-        this.Finalize() ;
+        typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null) ;
         GC.SuppressFinalize (this) ;
     }
 }

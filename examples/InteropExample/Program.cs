@@ -3,6 +3,7 @@
 using System;
 using ChilkatZip2Lib;
 using ComStandIn;
+using ImgeditLibCtl;
 using ScanLibCtl;
 
 internal static class Program
@@ -11,6 +12,7 @@ internal static class Program
     {
         Scan();
         Zip();
+        Imgedit();
     }
 
     private static void Scan()
@@ -47,5 +49,25 @@ internal static class Program
                 break;
             }
         }
+    }
+
+    private static void Imgedit()
+    {
+        var tool = new StandInControl(typeof(_DImgAnnToolEvents));
+        var toolEvents = ComEvents.Provider<_DImgAnnToolEvents_Event>(tool);
+        toolEvents.MouseDown += (button, shift, x, y) => Console.WriteLine("annotation tool: mouse " + button + " down at " + x + "," + y);
+        tool.Fire(typeof(_DImgAnnToolEvents), "MouseDown", (short)1, (short)0, 120, 45);
+
+        var edit = new StandInControl(typeof(_DImgEditEvents));
+        var editEvents = ComEvents.Provider<_DImgEditEvents_Event>(edit);
+        editEvents.MarkEnd += (left, top, width, height, type, group) =>
+            Console.WriteLine("image edit: mark of type " + type + " in " + group + " at " + left + "," + top + " size " + width + "x" + height);
+        editEvents.Error += (short number, ref string description, int scode, string source, string helpFile, int helpContext, ref bool cancel) =>
+        {
+            Console.WriteLine("image edit: error " + number + ": " + description + ", display cancelled");
+            cancel = true;
+        };
+        edit.Fire(typeof(_DImgEditEvents), "MarkEnd", 10, 20, 200, 50, (short)7, "notes");
+        edit.Fire(typeof(_DImgEditEvents), "Error", (short)321, "page not found", 0, "edit", "", 0, false);
     }
 }
