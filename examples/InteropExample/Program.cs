@@ -1,10 +1,13 @@
 // Acts as the controls through the COM stand-in: subscribes to their events the way a program does,
 // fires events as the controls would, and prints what the handlers received.
 using System;
+using System.Runtime.InteropServices.ComTypes;
+using AxThumbnailLibCtl;
 using ChilkatZip2Lib;
 using ComStandIn;
 using ImgeditLibCtl;
 using ScanLibCtl;
+using ThumbnailLibCtl;
 
 internal static class Program
 {
@@ -13,6 +16,7 @@ internal static class Program
         Scan();
         Zip();
         Imgedit();
+        Thumbnail();
     }
 
     private static void Scan()
@@ -69,5 +73,23 @@ internal static class Program
         };
         edit.Fire(typeof(_DImgEditEvents), "MarkEnd", 10, 20, 200, 50, (short)7, "notes");
         edit.Fire(typeof(_DImgEditEvents), "Error", (short)321, "page not found", 0, "edit", "", 0, false);
+    }
+
+    private static void Thumbnail()
+    {
+        var thumbnail = new StandInControl(typeof(_DImgThumbnailEvents));
+        var events = ComEvents.Provider<_DImgThumbnailEvents_Event>(thumbnail);
+        events.Click += thumb => Console.WriteLine("thumbnail: thumb " + thumb + " clicked");
+
+        // The Windows Forms wrapper: its multicaster advised on the control, as CreateSink connects it.
+        var wrapper = new AxImgThumbnail();
+        var iid = typeof(_DImgThumbnailEvents).GUID;
+        thumbnail.FindConnectionPoint(ref iid, out IConnectionPoint point);
+        point.Advise(new AxImgThumbnailEventMulticaster(wrapper), out _);
+        wrapper.ClickEvent += (sender, e) => Console.WriteLine("AxImgThumbnail: thumb " + e.thumbNumber + " clicked, sender is the wrapper: " + (sender == wrapper));
+        wrapper.ThumbDrop += (sender, e) => Console.WriteLine("AxImgThumbnail: " + e.dropCount + " thumbs dropped before " + e.insertBefore);
+
+        thumbnail.Fire(typeof(_DImgThumbnailEvents), "Click", 3);
+        thumbnail.Fire(typeof(_DImgThumbnailEvents), "ThumbDrop", 5, 2, (short)0);
     }
 }
