@@ -36,12 +36,13 @@ Module Program
             Return 2
         End If
         Dim lcAddress As String = Utility.GetAppSetting("ServiceAddress")
+        Dim loBinding As New BasicHttpBinding() With {.MaxReceivedMessageSize = Integer.MaxValue}
         Using loHost As New ServiceHost(GetType(ExportService), New Uri(lcAddress))
-            loHost.AddServiceEndpoint(GetType(IExportService), New BasicHttpBinding() With {.MaxReceivedMessageSize = Integer.MaxValue}, "")
+            loHost.AddServiceEndpoint(GetType(IExportService), loBinding, "")
             loHost.Description.Behaviors.Find(Of ServiceDebugBehavior)().IncludeExceptionDetailInFaults = True
             loHost.Open()
 
-            Dim loFactory As New ChannelFactory(Of IExportService)(New BasicHttpBinding() With {.MaxReceivedMessageSize = Integer.MaxValue}, New EndpointAddress(lcAddress))
+            Dim loFactory As New ChannelFactory(Of IExportService)(loBinding, New EndpointAddress(lcAddress))
             loFactory.Endpoint.Behaviors.Add(New CustomEndpointBehavior(New UserToken("LDCCM", New LoginDetails(args(0), args(1)))))
             Try
                 Dim loDetail As ZipFileDetail = loFactory.CreateChannel().Export(args(2))
