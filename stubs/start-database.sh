@@ -13,7 +13,9 @@ if [ ! -s "$data/PG_VERSION" ]; then
   run "$bin/initdb -D '$data' -U postgres --pwfile='$pw' --auth-host=scram-sha-256 --auth-local=trust" >/dev/null
   rm -f "$pw"
 fi
-if ! run "$bin/pg_ctl -D '$data' status" >/dev/null 2>&1; then
+if ! "$bin/pg_isready" -q -h 127.0.0.1 -p $port; then
+  # nothing answers: lock files left by an earlier machine's server may name a PID now in other use
+  rm -f "$data/postmaster.pid" /tmp/.s.PGSQL.$port.lock
   run "$bin/pg_ctl -D '$data' -l '$data/server.log' -w -o \"-h 127.0.0.1 -p $port -k /tmp\" start" >/dev/null
 fi
 psql_admin() { run "$bin/psql -h /tmp -p $port -U postgres -tAq $*"; }
