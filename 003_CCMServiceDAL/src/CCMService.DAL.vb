@@ -353,7 +353,7 @@ Public Class CCMConnection
         ''''''' 1 -- For Exec Proc with Cursor
         ''''''' 2 -- For Exec Proc with Single Line Parameter
         Dim lcEmpData() As String
-        Dim loTran As OracleTransaction
+        Dim loTran As OracleTransaction = Nothing
         Dim loCommand As New OracleCommand
         Dim CursorPosition() As Integer = Nothing
 
@@ -482,13 +482,15 @@ Public Class CCMConnection
                             Return .Parameters(0).Value.ToString
                         End If
                     Else
+                        loTran.Rollback()
                         Return "01Invalid Parameter Passed"
                     End If
                 End With
             End If
         Catch ex As Exception
-            ' Errors return the exception text in place of a status string, so callers can tell
-            ' them apart only by content.
+            ' Errors roll back and return the exception text in place of a status string, so
+            ' callers can tell them apart only by content.
+            If loTran IsNot Nothing AndAlso loTran.Connection IsNot Nothing Then loTran.Rollback()
             gcMessage = ex.Message
             Return gcMessage
         Finally
@@ -594,13 +596,14 @@ Public Class CCMConnection
                             Return New Tuple(Of DataSet, Boolean)(Nothing, False)
                         End If
                     Else
+                        loTran.Rollback()
                         gcMessage = "01Invalid Parameter Passed"
                         Return New Tuple(Of DataSet, Boolean)(Nothing, False)
                     End If
                 End With
             End If
         Catch ex As Exception
-            If loTran IsNot Nothing Then loTran.Rollback()
+            If loTran IsNot Nothing AndAlso loTran.Connection IsNot Nothing Then loTran.Rollback()
             ' The text starts with "01~", followed by the message and this method's name.
             gcMessage = "01~Error Description : " & ex.Message & vbCrLf & "Method : " & System.Reflection.MethodInfo.GetCurrentMethod.Name
             Return New Tuple(Of DataSet, Boolean)(Nothing, False)

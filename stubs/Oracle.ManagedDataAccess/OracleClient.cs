@@ -95,7 +95,7 @@ namespace Oracle.ManagedDataAccess.Client
             ConnectionString = builder.ConnectionString;
         }
 
-        public OracleTransaction BeginTransaction() => new OracleTransaction(Inner.BeginTransaction());
+        public OracleTransaction BeginTransaction() => new OracleTransaction(Inner.BeginTransaction(), this);
 
         public void Close() => Inner?.Close();
 
@@ -110,11 +110,14 @@ namespace Oracle.ManagedDataAccess.Client
     {
         internal readonly NpgsqlTransaction Inner;
 
-        internal OracleTransaction(NpgsqlTransaction inner) { Inner = inner; }
+        internal OracleTransaction(NpgsqlTransaction inner, OracleConnection connection) { Inner = inner; Connection = connection; }
 
-        public void Commit() => Inner.Commit();
+        // The connection, or null once the transaction is committed or rolled back.
+        public OracleConnection Connection { get; private set; }
 
-        public void Rollback() => Inner.Rollback();
+        public void Commit() { Inner.Commit(); Connection = null; }
+
+        public void Rollback() { Inner.Rollback(); Connection = null; }
     }
 
     public sealed class OracleParameter

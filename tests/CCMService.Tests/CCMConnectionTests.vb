@@ -136,7 +136,6 @@ Public Class CCMConnectionTests
             Assert.Equal(1, Saved(conn, "ok" & tag))
             Assert.Equal("No", conn.LD_ExecProcedure("ccm_dal_check", New ArrayList From {"p_result¥O¥C¥", "p_name¥I¥C¥no" & tag}, 2).TrimEnd())
             Assert.Equal(0, Saved(conn, "no" & tag))
-            Assert.Equal("01Invalid Parameter Passed", conn.LD_ExecProcedure("ccm_dal_check", New ArrayList From {"p_result¥O¥C¥", "p_name¥I¥C¥x" & tag}, 3))
         End Using
     End Sub
 
@@ -154,7 +153,32 @@ Public Class CCMConnectionTests
             Assert.Null(rolledBack.Item1)
             Assert.False(rolledBack.Item2)
             Assert.Equal(0, Saved(conn, "r" & tag))
-            Assert.False(conn.LD_ExecProcedureTemp("ccm_dal_stage", StageArgs("i" & tag, "1"), 5, temp).Item2)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EveryWayOutEndsItsTransaction()
+        Dim tag = Guid.NewGuid.ToString("N")
+        Using conn = ProcedureConnection()
+            Dim check = Function(name As String) New ArrayList From {"p_result¥O¥C¥", "p_name¥I¥C¥" & name & tag}
+            Dim commits = Sub(name As String)
+                              Assert.Equal("Ok done", conn.LD_ExecProcedure("ccm_dal_check", check(name), 2).TrimEnd())
+                              Assert.Equal(1, Saved(conn, name & tag))
+                          End Sub
+            Assert.Equal("01Invalid Parameter Passed", conn.LD_ExecProcedure("ccm_dal_check", check("ok0"), 7))
+            commits("ok1")
+            Assert.False(conn.LD_ExecProcedureTemp("ccm_dal_check", check("ok0"), 7, New ArrayList).Item2)
+            Assert.Equal("01Invalid Parameter Passed", conn.gcMessage)
+            commits("ok2")
+            Assert.Contains("ccm_dal_missing", conn.LD_ExecProcedure("ccm_dal_missing", New ArrayList From {"p¥I¥C¥x"}, 0))
+            commits("ok3")
+            Dim failed = conn.LD_ExecProcedureTemp("ccm_dal_check", check("ok4"), 2, New ArrayList From {"SELECT * FROM nowhere¥X"})
+            Assert.Null(failed.Item1)
+            Assert.False(failed.Item2)
+            Assert.StartsWith("01~Error Description : ", conn.gcMessage)
+            Assert.Equal(1, Saved(conn, "ok4" & tag))
+            commits("ok5")
+            Assert.Equal(0, Saved(conn, "ok0" & tag))
         End Using
     End Sub
 
