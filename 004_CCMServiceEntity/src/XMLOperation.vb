@@ -57,7 +57,7 @@ Public Class XMLOperation
         Dim lcFullFilePath As String = System.IO.Path.Combine(XmlDirectory, pcXmlFileName)
         Dim dst As Tuple(Of DataSet, Boolean) = Connection.LD_DataSet(pMultipleSql)
         pcErrorMsg = Connection.gcMessage
-        Return WriteDataSetAsXml(dst.Item1, pcXmlFileName)
+        Return New Tuple(Of String, Boolean)(WriteDataSetAsXml(dst.Item1, pcXmlFileName).Item1, dst.Item2)
     End Function
 
     Public Function WriteDataSetAsXml(ByRef dst As Object, Optional pcXmlFileName As String = "") As Tuple(Of String, Boolean)

@@ -92,10 +92,14 @@ Public Class EntityTests
 
             Dim many = loZip.DataSetToZip(New ArrayList From {"SELECT 1 AS a¥One", "SELECT 2 AS b¥Two"}, lcError, "e3set.xml", "e3set.zip", Caller)
             Assert.Equal(2, ReadZip(many).Tables("Two").Rows(0)("b"))
+            Dim failed = loZip.DataSetToZip(New ArrayList From {"SELECT * FROM no_table¥T"}, lcError, "e3bad.xml", "e3bad.zip", Caller)
+            Assert.Null(failed.ZipFileStream)
+            Assert.Contains("relation ""no_table"" does not exist", lcError)
 
             Dim log = File.ReadAllText(Logger.LogFile)
             Assert.Contains("[Query] UserName:tester MachineIp:127.0.0.9 MachineName:test-machine Query:SELECT 'e3' AS tag", log)
             Assert.Contains("[Info] UserName:tester MachineIp:127.0.0.9 MachineName:test-machine CreatingArchive e3.zip from xmlFile", log)
+            Assert.Contains("ZipFileOperation.DataSetToZip line 51: 42P01", log)
         End Using
     End Sub
 
