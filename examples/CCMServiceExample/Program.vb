@@ -9,7 +9,7 @@ End Interface
 
 ''' <summary>
 ''' The service's one operation: authenticate the caller from its header, log in with its
-''' credentials and return the query's result as a zip.
+''' credentials and return the query's result as a zip, or the reason it failed as a fault.
 ''' </summary>
 Public Class ExportService
     Implements IExportService
@@ -20,7 +20,9 @@ Public Class ExportService
         If Not loAuth.LoginRef.CCMConnect(loAuth.LoginRef, lcMessage) Then Throw New FaultException(lcMessage)
         Try
             Using loZip As New ZipFileOperation()
-                Return loZip.DataTableToZipFile(pcQuery, lcMessage, "Export.xml", "Export.zip", loAuth.RequestDetails)
+                Dim loDetail As ZipFileDetail = loZip.DataTableToZipFile(pcQuery, lcMessage, "Export.xml", "Export.zip", loAuth.RequestDetails)
+                If loDetail.ZipFileStream Is Nothing Then Throw New FaultException(lcMessage)
+                Return loDetail
             End Using
         Finally
             loAuth.LoginRef.CCMDisConnect()
