@@ -112,6 +112,10 @@ Public Class CCMConnectionTests
         Return New ArrayList From {"p_name¥I¥C¥" & name, "p_amount¥I¥N¥" & amount, "p_at¥I¥D¥2024-01-31 10:15:00", "p_status¥O¥C¥", "p_note¥O¥C¥"}
     End Function
 
+    Private Shared Function CheckArgs(name As String) As ArrayList
+        Return New ArrayList From {"p_result¥O¥C¥", "p_name¥I¥C¥" & name}
+    End Function
+
     Private Shared Function StageArgs(name As String, amount As String) As ArrayList
         Return New ArrayList From {"p_status¥O¥C¥", "p_name¥I¥C¥" & name, "p_amount¥I¥N¥" & amount}
     End Function
@@ -132,9 +136,9 @@ Public Class CCMConnectionTests
             Assert.StartsWith("98Error", conn.LD_ExecProcedure("ccm_dal_save", SaveArgs("err" & tag, "-98"), 1))
             Assert.Equal(0, Saved(conn, "err" & tag))
 
-            Assert.Equal("Ok done", conn.LD_ExecProcedure("ccm_dal_check", New ArrayList From {"p_result¥O¥C¥", "p_name¥I¥C¥ok" & tag}, 2).TrimEnd())
+            Assert.Equal("Ok done", conn.LD_ExecProcedure("ccm_dal_check", CheckArgs("ok" & tag), 2).TrimEnd())
             Assert.Equal(1, Saved(conn, "ok" & tag))
-            Assert.Equal("No", conn.LD_ExecProcedure("ccm_dal_check", New ArrayList From {"p_result¥O¥C¥", "p_name¥I¥C¥no" & tag}, 2).TrimEnd())
+            Assert.Equal("No", conn.LD_ExecProcedure("ccm_dal_check", CheckArgs("no" & tag), 2).TrimEnd())
             Assert.Equal(0, Saved(conn, "no" & tag))
         End Using
     End Sub
@@ -160,19 +164,18 @@ Public Class CCMConnectionTests
     Public Sub EveryWayOutEndsItsTransaction()
         Dim tag = Guid.NewGuid.ToString("N")
         Using conn = ProcedureConnection()
-            Dim check = Function(name As String) New ArrayList From {"p_result¥O¥C¥", "p_name¥I¥C¥" & name & tag}
             Dim commits = Sub(name As String)
-                              Assert.Equal("Ok done", conn.LD_ExecProcedure("ccm_dal_check", check(name), 2).TrimEnd())
+                              Assert.Equal("Ok done", conn.LD_ExecProcedure("ccm_dal_check", CheckArgs(name & tag), 2).TrimEnd())
                               Assert.Equal(1, Saved(conn, name & tag))
                           End Sub
-            Assert.Equal("01Invalid Parameter Passed", conn.LD_ExecProcedure("ccm_dal_check", check("ok0"), 7))
+            Assert.Equal("01Invalid Parameter Passed", conn.LD_ExecProcedure("ccm_dal_check", CheckArgs("ok0" & tag), 7))
             commits("ok1")
-            Assert.False(conn.LD_ExecProcedureTemp("ccm_dal_check", check("ok0"), 7, New ArrayList).Item2)
+            Assert.False(conn.LD_ExecProcedureTemp("ccm_dal_check", CheckArgs("ok0" & tag), 7, New ArrayList).Item2)
             Assert.Equal("01Invalid Parameter Passed", conn.gcMessage)
             commits("ok2")
             Assert.Contains("ccm_dal_missing", conn.LD_ExecProcedure("ccm_dal_missing", New ArrayList From {"p¥I¥C¥x"}, 0))
             commits("ok3")
-            Dim failed = conn.LD_ExecProcedureTemp("ccm_dal_check", check("ok4"), 2, New ArrayList From {"SELECT * FROM nowhere¥X"})
+            Dim failed = conn.LD_ExecProcedureTemp("ccm_dal_check", CheckArgs("ok4" & tag), 2, New ArrayList From {"SELECT * FROM nowhere¥X"})
             Assert.Null(failed.Item1)
             Assert.False(failed.Item2)
             Assert.StartsWith("01~Error Description : ", conn.gcMessage)
