@@ -11,7 +11,8 @@ Public Class CCMConnection
     Private moOracleDataAdapter As OracleDataAdapter = Nothing
     ''' <summary>
     ''' Created on first use and reused afterwards, so connecting again changes only the connection
-    ''' string of the same object, not the instance.
+    ''' string of the same object, not the instance. A disconnect disposes it, and the next connect
+    ''' creates a new one.
     ''' </summary>
     Private ReadOnly Property OraConnection() As OracleConnection
         Get
@@ -160,13 +161,14 @@ Public Class CCMConnection
     End Function
 
     ''' <summary>
-    ''' Called before any connect, gConnection is Nothing; the resulting error is caught and
-    ''' reported as False with text in gcMessage.
+    ''' Called before any connect or after a disconnect, gConnection is Nothing; the resulting
+    ''' error is caught and reported as False with text in gcMessage.
     ''' </summary>
     Public Function LD_Disconnect() As Boolean
         Try
             If gConnection.State <> ConnectionState.Closed Then gConnection.Close()
             gConnection.Dispose()
+            gConnection = Nothing
             LD_Disconnect = True
         Catch pException As Exception
             gcMessage = pException.Message

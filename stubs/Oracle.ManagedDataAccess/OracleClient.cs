@@ -67,6 +67,8 @@ namespace Oracle.ManagedDataAccess.Client
 
         public void Open()
         {
+            // Like the provider's, a disposed connection can't be opened again.
+            if (disposed) throw new ObjectDisposedException(nameof(OracleConnection));
             Inner?.Dispose();
             Inner = new NpgsqlConnection(NpgsqlConnectionString());
             try
@@ -99,10 +101,13 @@ namespace Oracle.ManagedDataAccess.Client
 
         public void Close() => Inner?.Close();
 
+        private bool disposed;
+
         public void Dispose()
         {
             Inner?.Dispose();
             Inner = null;
+            disposed = true;
         }
     }
 
