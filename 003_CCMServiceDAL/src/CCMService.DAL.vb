@@ -409,8 +409,8 @@ Public Class CCMConnection
                             Next
                             Return lcRetString
                         End If
-                    ElseIf p_CalledFrom = 1 Then
-                        If CursorPosition Is Nothing Then
+                    ElseIf p_CalledFrom = 1 AndAlso CursorPosition IsNot Nothing Then
+                        If CursorPosition.Length = 1 Then
                             If .Parameters(CursorPosition(0)).Value.ToString.Substring(0, 2) = "99" Or .Parameters(CursorPosition(0)).Value.ToString.Substring(0, 2) = "97" Or .Parameters(CursorPosition(0)).Value.ToString.Substring(0, 2) = "96" Or .Parameters(CursorPosition(0)).Value.ToString.Substring(0, 2) = "95" Then
                                 loTran.Commit()
                                 Return .Parameters(CursorPosition(0)).Value.ToString
@@ -462,14 +462,14 @@ Public Class CCMConnection
                                         lcBoolCommit = True
                                         loTran.Rollback()
                                     End If
-                                    ' Failed outputs are trimmed and followed by "¥". The final
-                                    ' character of the joined string is dropped afterwards, e.g.
+                                    ' Failed outputs are trimmed and followed by "¥". A "¥" that
+                                    ' ends the joined string is dropped afterwards, e.g.
                                     ' "99Saved" then "01Bad" gives "99Saved01Bad¥", which becomes
                                     ' "99Saved01Bad".
                                     lcRetString += .Parameters(CursorPosition(LP)).Value.ToString.Trim + "¥"
                                 End If
                             Next
-                            If lcRetString.Length > 0 Then lcRetString = lcRetString.Substring(0, lcRetString.Length - 1)
+                            If lcRetString.EndsWith("¥") Then lcRetString = lcRetString.Substring(0, lcRetString.Length - 1)
                             Return lcRetString
                         End If
                     ElseIf p_CalledFrom = 2 Then

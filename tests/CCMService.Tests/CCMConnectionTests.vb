@@ -100,7 +100,9 @@ Public Class CCMConnectionTests
             "CREATE OR REPLACE PROCEDURE ccm_dal_check(OUT p_result text, p_name text) LANGUAGE plpgsql AS $$ " &
             "BEGIN INSERT INTO ccm_dal_saved (name) VALUES (p_name); p_result := CASE WHEN p_name LIKE 'ok%' THEN 'Ok done' ELSE 'No' END; END $$",
             "CREATE OR REPLACE PROCEDURE ccm_dal_stage(OUT p_status text, p_name text, p_amount numeric) LANGUAGE plpgsql AS $$ " &
-            "BEGIN INSERT INTO ccm_dal_saved (name, amount) VALUES (p_name, p_amount); p_status := CASE WHEN p_amount >= 0 THEN '99Staged' ELSE '01Bad' END; END $$")
+            "BEGIN INSERT INTO ccm_dal_saved (name, amount) VALUES (p_name, p_amount); p_status := CASE WHEN p_amount >= 0 THEN '99Staged' ELSE '01Bad' END; END $$",
+            "CREATE OR REPLACE PROCEDURE ccm_dal_pair(OUT p_first text, OUT p_second text) LANGUAGE plpgsql AS $$ BEGIN p_first := '99First'; p_second := '97Queued'; END $$",
+            "CREATE OR REPLACE PROCEDURE ccm_dal_note(p_name text) LANGUAGE plpgsql AS $$ BEGIN INSERT INTO ccm_dal_saved (name) VALUES (p_name); END $$")
         Return conn
     End Function
 
@@ -135,6 +137,7 @@ Public Class CCMConnectionTests
             Assert.Equal(0, Saved(conn, "bad" & tag))
             Assert.StartsWith("98Error", conn.LD_ExecProcedure("ccm_dal_save", SaveArgs("err" & tag, "-98"), 1))
             Assert.Equal(0, Saved(conn, "err" & tag))
+            Assert.Equal("99First".PadRight(5000) & "97Queued".PadRight(5000), conn.LD_ExecProcedure("ccm_dal_pair", New ArrayList From {"p_first¥O¥C¥", "p_second¥O¥C¥"}, 1))
 
             Assert.Equal("Ok done", conn.LD_ExecProcedure("ccm_dal_check", CheckArgs("ok" & tag), 2).TrimEnd())
             Assert.Equal(1, Saved(conn, "ok" & tag))
@@ -170,6 +173,7 @@ Public Class CCMConnectionTests
                           End Sub
             Assert.Equal("01Invalid Parameter Passed", conn.LD_ExecProcedure("ccm_dal_check", CheckArgs("ok0" & tag), 7))
             commits("ok1")
+            Assert.Equal("01Invalid Parameter Passed", conn.LD_ExecProcedure("ccm_dal_note", New ArrayList From {"p_name¥I¥C¥ok0" & tag}, 1))
             Assert.False(conn.LD_ExecProcedureTemp("ccm_dal_check", CheckArgs("ok0" & tag), 7, New ArrayList).Item2)
             Assert.Equal("01Invalid Parameter Passed", conn.gcMessage)
             commits("ok2")
