@@ -219,6 +219,7 @@ Public Class CCMConnection
                     sp = Split(pMultipleQuery(LP), "¥")
                     DA = New OracleDataAdapter(sp(0), gConnection)
                     DA.Fill(DS, sp(1))
+                    DA.Dispose()
                 Next
                 gcMessage = "99"
                 Return New Tuple(Of DataSet, Boolean)(DS, True)
@@ -282,7 +283,9 @@ Public Class CCMConnection
         Dim lcSQL As String = String.Empty
         Try
             If gConnection.State = ConnectionState.Open Then
-                Return (New OracleCommand(pSQL, gConnection)).ExecuteNonQuery
+                Using cmd As New OracleCommand(pSQL, gConnection)
+                    Return cmd.ExecuteNonQuery
+                End Using
             Else
                 Return -1
             End If
@@ -300,9 +303,10 @@ Public Class CCMConnection
         Dim lcSQL As String = String.Empty
         Try
             If gConnection.State = ConnectionState.Open Then
-                Dim cmd = New OracleCommand(p_SQL, gConnection)
-                AssignBlobData(OracleDbType.Blob, parameterName, cmd, fileFullName:=FileFullname)
-                Return cmd.ExecuteNonQuery
+                Using cmd As New OracleCommand(p_SQL, gConnection)
+                    AssignBlobData(OracleDbType.Blob, parameterName, cmd, fileFullName:=FileFullname)
+                    Return cmd.ExecuteNonQuery
+                End Using
             Else
                 Return -1
             End If
@@ -319,7 +323,9 @@ Public Class CCMConnection
     Public Function LD_ExecuteScalar(ByVal pSQL As String) As Object
         Try
             If gConnection.State = ConnectionState.Open Then
-                Return (New OracleCommand(pSQL, gConnection)).ExecuteScalar
+                Using cmd As New OracleCommand(pSQL, gConnection)
+                    Return cmd.ExecuteScalar
+                End Using
             Else
                 Return Nothing
             End If
@@ -547,6 +553,7 @@ Public Class CCMConnection
                             Sp = Split(CStr(p_TempTables(LP)), "¥")
                             DA = New OracleDataAdapter(Sp(0), gConnection)
                             DA.Fill(DS, Sp(1))
+                            DA.Dispose()
                         Next
                         loTran.Commit()
                         Return New Tuple(Of DataSet, Boolean)(DS, True)
@@ -560,6 +567,7 @@ Public Class CCMConnection
                                 Sp = Split(CStr(p_TempTables(LP)), "¥")
                                 DA = New OracleDataAdapter(Sp(0), gConnection)
                                 DA.Fill(DS, Sp(1))
+                                DA.Dispose()
                             Next
                             Return New Tuple(Of DataSet, Boolean)(DS, True)
                         ElseIf .Parameters(0).Value.ToString.Substring(0, 2) = "98" Then
@@ -570,6 +578,7 @@ Public Class CCMConnection
                                     Sp = Split(CStr(p_TempTables(LP)), "¥")
                                     DA = New OracleDataAdapter(Sp(0), gConnection)
                                     DA.Fill(DS, Sp(1))
+                                    DA.Dispose()
                                 Next
                                 Return New Tuple(Of DataSet, Boolean)(DS, True)
                             Else
@@ -590,6 +599,7 @@ Public Class CCMConnection
                                 Sp = Split(CStr(p_TempTables(LP)), "¥")
                                 DA = New OracleDataAdapter(Sp(0), gConnection)
                                 DA.Fill(DS, Sp(1))
+                                DA.Dispose()
                             Next
                             Return New Tuple(Of DataSet, Boolean)(DS, True)
                         Else
@@ -609,6 +619,8 @@ Public Class CCMConnection
             ' The text starts with "01~", followed by the message and this method's name.
             gcMessage = "01~Error Description : " & ex.Message & vbCrLf & "Method : " & System.Reflection.MethodInfo.GetCurrentMethod.Name
             Return New Tuple(Of DataSet, Boolean)(Nothing, False)
+        Finally
+            loCommand.Dispose()
         End Try
 
     End Function
