@@ -37,6 +37,7 @@ Public Class LoginDetails
     End Property
 
     Private Sub CreateConnInstance()
+        If Connection IsNot Nothing Then Connection.Dispose()
         Connection = New CCMConnection()
     End Sub
 
