@@ -45,6 +45,10 @@ Public Class AuthenticateClient
             ElseIf UserTokenRef IsNot Nothing AndAlso UserTokenRef.Project <> "LDCCM" Then
                 Throw New Exception("Authentication failed for user.")
             End If
+            ''// The credentials are checked against this service's own data source, not the caller's
+            Dim lcMessage As String = String.Empty
+            LoginRef.DataString = Utility.GetAppSetting("DataSource")
+            If Not LoginRef.DPConnect(LoginRef, lcMessage) Then Throw New Exception(lcMessage)
         Catch ex As Exception
             ServiceError.CatchOperations(ex, Nothing)
         End Try

@@ -47,15 +47,17 @@ Public Class AuthenticationTests
 
     <Fact>
     Public Sub TokenReachesTheServiceInTheHeader()
-        Dim token As New UserToken("LDCCM", New LoginDetails("tester", "secret"))
-        Assert.Equal("tester@" & Environment.MachineName & "/secret", CallService(New CustomEndpointBehavior(token)))
+        Dim token As New UserToken("LDCCM", New LoginDetails("ccm", "ccm") With {.DataString = "127.0.0.1:1/elsewhere"})
+        Assert.Equal("ccm@" & Environment.MachineName & "/ccm", CallService(New CustomEndpointBehavior(token)))
     End Sub
 
     <Fact>
-    Public Sub MissingHeaderOrOtherProjectIsRefused()
+    Public Sub MissingHeaderOtherProjectOrWrongPasswordIsRefused()
         Assert.Equal("Authentication failed for user.", Assert.ThrowsAny(Of FaultException)(Function() CallService(Nothing)).Message)
         Dim other As New CustomEndpointBehavior(New UserToken("OTHER", New LoginDetails("tester", "secret")))
         Assert.Equal("Authentication failed for user.", Assert.ThrowsAny(Of FaultException)(Function() CallService(other)).Message)
+        Dim wrong As New CustomEndpointBehavior(New UserToken("LDCCM", New LoginDetails("ccm", "secret")))
+        Assert.Equal("Invalid Username/Password", Assert.ThrowsAny(Of FaultException)(Function() CallService(wrong)).Message)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
