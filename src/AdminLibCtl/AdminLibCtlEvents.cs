@@ -9,14 +9,14 @@ namespace AdminLibCtl
 	/// </summary>
 	[ComImport]
 	[Guid("009541A2-3B81-101C-92F3-040224009C02")]
-	[TypeLibType(4096)]
-	[InterfaceType(2)]
+	[TypeLibType(TypeLibTypeFlags.FDispatchable)]
+	[InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
 	public interface _DImgAdminEvents
 	{
 	}
 
 	[ComEventInterface(typeof(_DImgAdminEvents), typeof(_DImgAdminEvents_EventProvider))]
-	[TypeLibType(16)]
+	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComVisible(false)]
 	public interface _DImgAdminEvents_Event
 	{

@@ -7,12 +7,12 @@ using System.Runtime.InteropServices.ComTypes;
 namespace AdminLibCtl
 {
 	/// <summary>
-	/// TypeLibType(34) combines FCanCreate and FControl. The event-interface name in
+	/// The class is a control that can be created. The event-interface name in
 	/// ComSourceInterfaces must match _DImgAdminEvents exactly, and the list ends in a double null.
 	/// </summary>
 	[ComImport]
 	[Guid("009541A0-3B81-101C-92F3-040224009C02")]
-	[TypeLibType(34)]
+	[TypeLibType(TypeLibTypeFlags.FCanCreate | TypeLibTypeFlags.FControl)]
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComSourceInterfaces("AdminLibCtl._DImgAdminEvents\0\0")]
 	public class ImgAdminClass : _DImgAdmin, ImgAdmin, _DImgAdminEvents_Event
@@ -46,20 +46,20 @@ namespace AdminLibCtl
 		public virtual extern void Append([MarshalAs(UnmanagedType.BStr)] string Source, int SourcePage, int NumPages, [Optional] [MarshalAs(UnmanagedType.Struct)] object CompressionType, [Optional] [MarshalAs(UnmanagedType.Struct)] object CompressionInfo);
 
 		/// <summary>
-		/// TypeLibFunc(64) is FHidden. The method is hidden from type-library browsers but can
+		/// FHidden: the method is hidden from type-library browsers but can
 		/// still be called.
 		/// </summary>
 		[DispId(106)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), TypeLibFunc(64)]
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), TypeLibFunc(TypeLibFuncFlags.FHidden)]
 		public virtual extern CompTypeValue GetSysCompressionType(short ImageType);
 
 		[DispId(107)]
-		[TypeLibFunc(64)]
+		[TypeLibFunc(TypeLibFuncFlags.FHidden)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		public virtual extern int GetSysCompressionInfo(short ImageType);
 
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-		[TypeLibFunc(64)]
+		[TypeLibFunc(TypeLibFuncFlags.FHidden)]
 		[DispId(108)]
 		public virtual extern FileTypeValue GetSysFileType(short ImageType);
 
@@ -73,7 +73,7 @@ namespace AdminLibCtl
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(111)]
 		public virtual extern void Replace([MarshalAs(UnmanagedType.BStr)] string Source, int SourcePage, int DestinationPage, int NumPages, [MarshalAs(UnmanagedType.Struct), Optional] object CompressionType, [Optional] [MarshalAs(UnmanagedType.Struct)] object CompressionInfo);
 
-		[TypeLibFunc(64)]
+		[TypeLibFunc(TypeLibFuncFlags.FHidden)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(112)]
 		public virtual extern void SetSystemFileAttributes(PageTypeValue PageType, FileTypeValue FileType, CompTypeValue CompressionType, int CompressionInfo);
 
@@ -95,7 +95,7 @@ namespace AdminLibCtl
 		public virtual extern int ShowFileProperties([MarshalAs(UnmanagedType.BStr)] string OriginalFile, [Optional] [MarshalAs(UnmanagedType.Struct)] object bShowImageTabForOriginalFile, [Optional] [MarshalAs(UnmanagedType.Struct)] object bIsReadOnly);
 
 		[DispId(121)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), TypeLibFunc(64)]
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), TypeLibFunc(TypeLibFuncFlags.FHidden)]
 		public virtual extern void SetFileProperties();
 
 		/// <summary>
@@ -173,14 +173,14 @@ namespace AdminLibCtl
 		VerifyReadWrite
 	}
 	/// <summary>
-	/// InterfaceType(2) makes this a dispatch-only interface. Calls go through IDispatch by DispId,
+	/// InterfaceIsIDispatch makes this a dispatch-only interface. Calls go through IDispatch by DispId,
 	/// so member order here does not matter, but every DispId must match the control and the class
 	/// above.
 	/// </summary>
 	[ComImport]
 	[Guid("009541A1-3B81-101C-92F3-040224009C02")]
-	[TypeLibType(4096)]
-	[InterfaceType(2)]
+	[TypeLibType(TypeLibTypeFlags.FDispatchable)]
+	[InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
 	public interface _DImgAdmin
 	{
 		[DispId(101)]
@@ -188,7 +188,7 @@ namespace AdminLibCtl
 		[return: MarshalAs(UnmanagedType.BStr)]
 		string GetUniqueName([MarshalAs(UnmanagedType.BStr)] string Path, [MarshalAs(UnmanagedType.BStr)] string Template, [MarshalAs(UnmanagedType.BStr)] string Extension);
 
-		[TypeLibFunc(64)]
+		[TypeLibFunc(TypeLibFuncFlags.FHidden)]
 		[DispId(108)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		FileTypeValue GetSysFileType(short ImageType);
@@ -221,12 +221,12 @@ namespace AdminLibCtl
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		void Append([MarshalAs(UnmanagedType.BStr)] string Source, int SourcePage, int NumPages, [MarshalAs(UnmanagedType.Struct), Optional] object CompressionType, [MarshalAs(UnmanagedType.Struct), Optional] object CompressionInfo);
 
-		[TypeLibFunc(64)]
+		[TypeLibFunc(TypeLibFuncFlags.FHidden)]
 		[DispId(106)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		CompTypeValue GetSysCompressionType(short ImageType);
 
-		[TypeLibFunc(64)]
+		[TypeLibFunc(TypeLibFuncFlags.FHidden)]
 		[DispId(107)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		int GetSysCompressionInfo(short ImageType);
@@ -244,7 +244,7 @@ namespace AdminLibCtl
 		void Replace([MarshalAs(UnmanagedType.BStr)] string Source, int SourcePage, int DestinationPage, int NumPages, [MarshalAs(UnmanagedType.Struct), Optional] object CompressionType, [MarshalAs(UnmanagedType.Struct), Optional] object CompressionInfo);
 
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-		[TypeLibFunc(64)]
+		[TypeLibFunc(TypeLibFuncFlags.FHidden)]
 		[DispId(112)]
 		void SetSystemFileAttributes(PageTypeValue PageType, FileTypeValue FileType, CompTypeValue CompressionType, int CompressionInfo);
 
@@ -258,7 +258,7 @@ namespace AdminLibCtl
 		int ShowFileProperties([MarshalAs(UnmanagedType.BStr)] string OriginalFile, [Optional] [MarshalAs(UnmanagedType.Struct)] object bShowImageTabForOriginalFile, [Optional] [MarshalAs(UnmanagedType.Struct)] object bIsReadOnly);
 
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-		[TypeLibFunc(64)]
+		[TypeLibFunc(TypeLibFuncFlags.FHidden)]
 		[DispId(121)]
 		void SetFileProperties();
 	}

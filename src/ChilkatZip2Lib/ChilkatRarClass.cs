@@ -10,7 +10,7 @@ namespace ChilkatZip2Lib
 	[ComImport()]
 	[Guid("5955EBE4-CEAD-4534-BA35-B098A8D00F13")]
 	[ComSourceInterfaces("ChilkatZip2Lib._IChilkatRarEvents\0\0")]
-	[TypeLibType(2)]
+	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ClassInterface(ClassInterfaceType.None)]
 	public class ChilkatRarClass : IChilkatRar, ChilkatRar, _IChilkatRarEvents_Event
 	{

@@ -10,7 +10,7 @@ namespace ChilkatZip2Lib
 	[ComImport()]
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComSourceInterfaces("ChilkatZip2Lib._IChilkatRarEntryEvents\0\0")]
-	[TypeLibType(2)]
+	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[Guid("CFA4C304-1BB4-412E-9880-64CF6E6229E9")]
 	public class ChilkatRarEntryClass : IChilkatRarEntry, ChilkatRarEntry, _IChilkatRarEntryEvents_Event
 	{

@@ -11,7 +11,7 @@ namespace ScanLibCtl {
         System.Runtime.InteropServices.ComImportAttribute(),
         System.Runtime.InteropServices.GuidAttribute("84926CA2-2941-101C-816F-0E6013114B7F"), 
         System.Runtime.InteropServices.InterfaceTypeAttribute(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIDispatch), 
-        System.Runtime.InteropServices.TypeLibTypeAttribute((System.Int16)(4096))
+        System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FDispatchable)
     ]
     public interface _DImgScanEvents {
         
@@ -40,7 +40,7 @@ namespace ScanLibCtl {
         System.Runtime.InteropServices.ComImportAttribute(),
         System.Runtime.InteropServices.GuidAttribute("84926CA1-2941-101C-816F-0E6013114B7F"), 
         System.Runtime.InteropServices.InterfaceTypeAttribute(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIDispatch), 
-        System.Runtime.InteropServices.TypeLibTypeAttribute((System.Int16)(4096))
+        System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FDispatchable)
     ]
     public interface _DImgScan {
         [System.Runtime.InteropServices.DispIdAttribute(100)]
@@ -146,7 +146,7 @@ namespace ScanLibCtl {
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
     [System.Runtime.InteropServices.ComSourceInterfacesAttribute("ScanLibCtl._DImgScanEvents\0\0")]
     [System.Runtime.InteropServices.GuidAttribute("84926CA0-2941-101C-816F-0E6013114B7F")]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute((System.Int16)(34))]
+    [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate | System.Runtime.InteropServices.TypeLibTypeFlags.FControl)]
     public class ImgScanClass : _DImgScan, ImgScan, _DImgScanEvents_Event {
         
         [System.Runtime.InteropServices.DispIdAttribute(100)]
@@ -419,7 +419,7 @@ namespace ScanLibCtl {
     }
     
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute((System.Int16)(16))]
+    [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
     public sealed class _DImgScanEvents_SinkHelper : _DImgScanEvents {
         
         public _DImgScanEvents_ScanStartedEventHandler m_ScanStartedDelegate;

@@ -5,7 +5,7 @@ namespace ScanLibCtl {
     /// with the control, which advises a sink helper on the control's connection point.
     /// </summary>
     [System.Runtime.InteropServices.ComEventInterfaceAttribute(typeof(_DImgScanEvents), typeof(_DImgScanEvents_EventProvider))]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute((System.Int16)(16))]
+    [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public interface _DImgScanEvents_Event {
         
