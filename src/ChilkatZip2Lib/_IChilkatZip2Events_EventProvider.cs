@@ -35,7 +35,7 @@ namespace ChilkatZip2Lib
 			// FindConnectionPoint throws and neither field is set.
 			Guid tmp = new Guid(new byte[] { 0xd8, 0xde, 0x37, 0x6d, 0x44, 0x19, 0x32, 0x4e, 0x93, 0xfd, 0xb9, 0x61, 0xe, 0xa, 0xd8, 0xe3 });
 			m_ConnectionPointContainer.FindConnectionPoint( ref tmp, out pCP);
-			m_ConnectionPoint = (IConnectionPoint)pCP;
+			m_ConnectionPoint = pCP;
 			m_aEventSinkHelpers = new ArrayList();
 		}
 
@@ -81,7 +81,7 @@ namespace ChilkatZip2Lib
 					{	do
 						{
 							_IChilkatZip2Events_SinkHelper sinkHelper = (_IChilkatZip2Events_SinkHelper)(m_aEventSinkHelpers[index]);
-							if(sinkHelper.m_UnzipPercentDoneDelegate != null && (sinkHelper.m_UnzipPercentDoneDelegate.Equals(handler) == true))
+							if(sinkHelper.m_UnzipPercentDoneDelegate != null && sinkHelper.m_UnzipPercentDoneDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								// The sink is already out of the list here. If Unadvise throws,
@@ -144,7 +144,7 @@ namespace ChilkatZip2Lib
 					{	do
 						{
 							_IChilkatZip2Events_SinkHelper sinkHelper = (_IChilkatZip2Events_SinkHelper)(m_aEventSinkHelpers[index]);
-							if(sinkHelper.m_WriteZipPercentDoneDelegate != null && (sinkHelper.m_WriteZipPercentDoneDelegate.Equals(handler) == true))
+							if(sinkHelper.m_WriteZipPercentDoneDelegate != null && sinkHelper.m_WriteZipPercentDoneDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -200,7 +200,7 @@ namespace ChilkatZip2Lib
 					{	do
 						{
 							_IChilkatZip2Events_SinkHelper sinkHelper = (_IChilkatZip2Events_SinkHelper)(m_aEventSinkHelpers[index]);
-							if(sinkHelper.m_AddFilesEndDelegate != null && (sinkHelper.m_AddFilesEndDelegate.Equals(handler) == true))
+							if(sinkHelper.m_AddFilesEndDelegate != null && sinkHelper.m_AddFilesEndDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -256,7 +256,7 @@ namespace ChilkatZip2Lib
 					{	do
 						{
 							_IChilkatZip2Events_SinkHelper sinkHelper = (_IChilkatZip2Events_SinkHelper)(m_aEventSinkHelpers[index]);
-							if(sinkHelper.m_FileUnzippedDelegate != null && (sinkHelper.m_FileUnzippedDelegate.Equals(handler) == true))
+							if(sinkHelper.m_FileUnzippedDelegate != null && sinkHelper.m_FileUnzippedDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -312,7 +312,7 @@ namespace ChilkatZip2Lib
 					{	do
 						{
 							_IChilkatZip2Events_SinkHelper sinkHelper = (_IChilkatZip2Events_SinkHelper)(m_aEventSinkHelpers[index]);
-							if(sinkHelper.m_ToBeAddedDelegate != null && (sinkHelper.m_ToBeAddedDelegate.Equals(handler) == true))
+							if(sinkHelper.m_ToBeAddedDelegate != null && sinkHelper.m_ToBeAddedDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -368,7 +368,7 @@ namespace ChilkatZip2Lib
 					{	do
 						{
 							_IChilkatZip2Events_SinkHelper sinkHelper = (_IChilkatZip2Events_SinkHelper)(m_aEventSinkHelpers[index]);
-							if(sinkHelper.m_FileAddedDelegate != null && (sinkHelper.m_FileAddedDelegate.Equals(handler) == true))
+							if(sinkHelper.m_FileAddedDelegate != null && sinkHelper.m_FileAddedDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -424,7 +424,7 @@ namespace ChilkatZip2Lib
 					{	do
 						{
 							_IChilkatZip2Events_SinkHelper sinkHelper = (_IChilkatZip2Events_SinkHelper)(m_aEventSinkHelpers[index]);
-							if(sinkHelper.m_UnzipBeginDelegate != null && (sinkHelper.m_UnzipBeginDelegate.Equals(handler) == true))
+							if(sinkHelper.m_UnzipBeginDelegate != null && sinkHelper.m_UnzipBeginDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -480,7 +480,7 @@ namespace ChilkatZip2Lib
 					{	do
 						{
 							_IChilkatZip2Events_SinkHelper sinkHelper = (_IChilkatZip2Events_SinkHelper)(m_aEventSinkHelpers[index]);
-							if(sinkHelper.m_UnzipEndDelegate != null && (sinkHelper.m_UnzipEndDelegate.Equals(handler) == true))
+							if(sinkHelper.m_UnzipEndDelegate != null && sinkHelper.m_UnzipEndDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -536,7 +536,7 @@ namespace ChilkatZip2Lib
 					{	do
 						{
 							_IChilkatZip2Events_SinkHelper sinkHelper = (_IChilkatZip2Events_SinkHelper)(m_aEventSinkHelpers[index]);
-							if(sinkHelper.m_WriteZipBeginDelegate != null && (sinkHelper.m_WriteZipBeginDelegate.Equals(handler) == true))
+							if(sinkHelper.m_WriteZipBeginDelegate != null && sinkHelper.m_WriteZipBeginDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -592,7 +592,7 @@ namespace ChilkatZip2Lib
 					{	do
 						{
 							_IChilkatZip2Events_SinkHelper sinkHelper = (_IChilkatZip2Events_SinkHelper)(m_aEventSinkHelpers[index]);
-							if(sinkHelper.m_WriteZipEndDelegate != null && (sinkHelper.m_WriteZipEndDelegate.Equals(handler) == true))
+							if(sinkHelper.m_WriteZipEndDelegate != null && sinkHelper.m_WriteZipEndDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -648,7 +648,7 @@ namespace ChilkatZip2Lib
 					{	do
 						{
 							_IChilkatZip2Events_SinkHelper sinkHelper = (_IChilkatZip2Events_SinkHelper)(m_aEventSinkHelpers[index]);
-							if(sinkHelper.m_ToBeZippedDelegate != null && (sinkHelper.m_ToBeZippedDelegate.Equals(handler) == true))
+							if(sinkHelper.m_ToBeZippedDelegate != null && sinkHelper.m_ToBeZippedDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -704,7 +704,7 @@ namespace ChilkatZip2Lib
 					{	do
 						{
 							_IChilkatZip2Events_SinkHelper sinkHelper = (_IChilkatZip2Events_SinkHelper)(m_aEventSinkHelpers[index]);
-							if(sinkHelper.m_FileZippedDelegate != null && (sinkHelper.m_FileZippedDelegate.Equals(handler) == true))
+							if(sinkHelper.m_FileZippedDelegate != null && sinkHelper.m_FileZippedDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -760,7 +760,7 @@ namespace ChilkatZip2Lib
 					{	do
 						{
 							_IChilkatZip2Events_SinkHelper sinkHelper = (_IChilkatZip2Events_SinkHelper)(m_aEventSinkHelpers[index]);
-							if(sinkHelper.m_ToBeUnzippedDelegate != null && (sinkHelper.m_ToBeUnzippedDelegate.Equals(handler) == true))
+							if(sinkHelper.m_ToBeUnzippedDelegate != null && sinkHelper.m_ToBeUnzippedDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -816,7 +816,7 @@ namespace ChilkatZip2Lib
 					{	do
 						{
 							_IChilkatZip2Events_SinkHelper sinkHelper = (_IChilkatZip2Events_SinkHelper)(m_aEventSinkHelpers[index]);
-							if(sinkHelper.m_AddFilesBeginDelegate != null && (sinkHelper.m_AddFilesBeginDelegate.Equals(handler) == true))
+							if(sinkHelper.m_AddFilesBeginDelegate != null && sinkHelper.m_AddFilesBeginDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);

@@ -22,7 +22,7 @@ internal sealed partial class _DImgAnnToolEvents_EventProvider : _DImgAnnToolEve
 
         // If this lookup throws, m_ConnectionPoint stays null and the next add tries again.
         m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out pCP) ;
-        m_ConnectionPoint = (IConnectionPoint) pCP ;
+        m_ConnectionPoint = pCP ;
         m_aEventSinkHelpers = new ArrayList () ;
     }
 

@@ -50,7 +50,7 @@ namespace ImgeditLibCtl {
             // exception. Neither field is assigned and the caller's finally still releases the
             // lock, so the next add simply tries Init again.
             this.m_ConnectionPointContainer.FindConnectionPoint(ref g, out tmp);
-            this.m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint) tmp;
+            this.m_ConnectionPoint = tmp;
             // Whenever Init runs, no helper is advised, because the list is either null or was
             // never filled. Replacing it with a new list therefore loses no cookie.
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();

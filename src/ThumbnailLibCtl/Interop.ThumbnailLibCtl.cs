@@ -169,7 +169,7 @@ namespace ThumbnailLibCtl {
                         156,
                         2});
             this.m_ConnectionPointContainer.FindConnectionPoint(ref tmpIID, out tmpConnectionPoint);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(tmpConnectionPoint));
+            this.m_ConnectionPoint = tmpConnectionPoint;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
@@ -222,7 +222,7 @@ namespace ThumbnailLibCtl {
                     while ((index < tmpCount)) {
                         _DImgThumbnailEvents_SinkHelper tmpSinkHelper = ((_DImgThumbnailEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((tmpSinkHelper.m_ClickDelegate != null) 
-                                    && ((((System.Delegate)(tmpSinkHelper.m_ClickDelegate)).Equals(((System.Delegate)(handler))) == true) 
+                                    && (tmpSinkHelper.m_ClickDelegate.Equals(handler) 
                                     && (handler != null)))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -281,7 +281,7 @@ namespace ThumbnailLibCtl {
                     while ((index < tmpCount)) {
                         _DImgThumbnailEvents_SinkHelper tmpSinkHelper = ((_DImgThumbnailEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((tmpSinkHelper.m_DblClickDelegate != null) 
-                                    && ((((System.Delegate)(tmpSinkHelper.m_DblClickDelegate)).Equals(((System.Delegate)(handler))) == true) 
+                                    && (tmpSinkHelper.m_DblClickDelegate.Equals(handler) 
                                     && (handler != null)))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -334,7 +334,7 @@ namespace ThumbnailLibCtl {
                     while ((index < tmpCount)) {
                         _DImgThumbnailEvents_SinkHelper tmpSinkHelper = ((_DImgThumbnailEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((tmpSinkHelper.m_MouseDownDelegate != null) 
-                                    && ((((System.Delegate)(tmpSinkHelper.m_MouseDownDelegate)).Equals(((System.Delegate)(handler))) == true) 
+                                    && (tmpSinkHelper.m_MouseDownDelegate.Equals(handler) 
                                     && (handler != null)))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -387,7 +387,7 @@ namespace ThumbnailLibCtl {
                     while ((index < tmpCount)) {
                         _DImgThumbnailEvents_SinkHelper tmpSinkHelper = ((_DImgThumbnailEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((tmpSinkHelper.m_MouseUpDelegate != null) 
-                                    && ((((System.Delegate)(tmpSinkHelper.m_MouseUpDelegate)).Equals(((System.Delegate)(handler))) == true) 
+                                    && (tmpSinkHelper.m_MouseUpDelegate.Equals(handler) 
                                     && (handler != null)))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -440,7 +440,7 @@ namespace ThumbnailLibCtl {
                     while ((index < tmpCount)) {
                         _DImgThumbnailEvents_SinkHelper tmpSinkHelper = ((_DImgThumbnailEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((tmpSinkHelper.m_MouseMoveDelegate != null) 
-                                    && ((((System.Delegate)(tmpSinkHelper.m_MouseMoveDelegate)).Equals(((System.Delegate)(handler))) == true) 
+                                    && (tmpSinkHelper.m_MouseMoveDelegate.Equals(handler) 
                                     && (handler != null)))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -493,7 +493,7 @@ namespace ThumbnailLibCtl {
                     while ((index < tmpCount)) {
                         _DImgThumbnailEvents_SinkHelper tmpSinkHelper = ((_DImgThumbnailEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((tmpSinkHelper.m_ThumbDropDelegate != null) 
-                                    && ((((System.Delegate)(tmpSinkHelper.m_ThumbDropDelegate)).Equals(((System.Delegate)(handler))) == true) 
+                                    && (tmpSinkHelper.m_ThumbDropDelegate.Equals(handler) 
                                     && (handler != null)))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -546,7 +546,7 @@ namespace ThumbnailLibCtl {
                     while ((index < tmpCount)) {
                         _DImgThumbnailEvents_SinkHelper tmpSinkHelper = ((_DImgThumbnailEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((tmpSinkHelper.m_ThumbDragDelegate != null) 
-                                    && ((((System.Delegate)(tmpSinkHelper.m_ThumbDragDelegate)).Equals(((System.Delegate)(handler))) == true) 
+                                    && (tmpSinkHelper.m_ThumbDragDelegate.Equals(handler) 
                                     && (handler != null)))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -599,7 +599,7 @@ namespace ThumbnailLibCtl {
                     while ((index < tmpCount)) {
                         _DImgThumbnailEvents_SinkHelper tmpSinkHelper = ((_DImgThumbnailEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((tmpSinkHelper.m_ErrorDelegate != null) 
-                                    && ((((System.Delegate)(tmpSinkHelper.m_ErrorDelegate)).Equals(((System.Delegate)(handler))) == true) 
+                                    && (tmpSinkHelper.m_ErrorDelegate.Equals(handler) 
                                     && (handler != null)))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -652,7 +652,7 @@ namespace ThumbnailLibCtl {
                     while ((index < tmpCount)) {
                         _DImgThumbnailEvents_SinkHelper tmpSinkHelper = ((_DImgThumbnailEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((tmpSinkHelper.m_KeyDownDelegate != null) 
-                                    && ((((System.Delegate)(tmpSinkHelper.m_KeyDownDelegate)).Equals(((System.Delegate)(handler))) == true) 
+                                    && (tmpSinkHelper.m_KeyDownDelegate.Equals(handler) 
                                     && (handler != null)))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -705,7 +705,7 @@ namespace ThumbnailLibCtl {
                     while ((index < tmpCount)) {
                         _DImgThumbnailEvents_SinkHelper tmpSinkHelper = ((_DImgThumbnailEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((tmpSinkHelper.m_KeyUpDelegate != null) 
-                                    && ((((System.Delegate)(tmpSinkHelper.m_KeyUpDelegate)).Equals(((System.Delegate)(handler))) == true) 
+                                    && (tmpSinkHelper.m_KeyUpDelegate.Equals(handler) 
                                     && (handler != null)))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -758,7 +758,7 @@ namespace ThumbnailLibCtl {
                     while ((index < tmpCount)) {
                         _DImgThumbnailEvents_SinkHelper tmpSinkHelper = ((_DImgThumbnailEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((tmpSinkHelper.m_ReadyStateChangeDelegate != null) 
-                                    && ((((System.Delegate)(tmpSinkHelper.m_ReadyStateChangeDelegate)).Equals(((System.Delegate)(handler))) == true) 
+                                    && (tmpSinkHelper.m_ReadyStateChangeDelegate.Equals(handler) 
                                     && (handler != null)))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
