@@ -33,8 +33,8 @@ namespace ChilkatZip2Lib
 			// Interface ID of the outgoing event interface, in the byte layout the Guid(byte[])
 			// constructor takes. If the container has no connection point for it,
 			// FindConnectionPoint throws and neither field is set.
-			Guid tmp = new Guid(new byte[] { 0xd8, 0xde, 0x37, 0x6d, 0x44, 0x19, 0x32, 0x4e, 0x93, 0xfd, 0xb9, 0x61, 0xe, 0xa, 0xd8, 0xe3 });
-			m_ConnectionPointContainer.FindConnectionPoint( ref tmp, out pCP);
+			Guid riid = new Guid(new byte[] { 0xd8, 0xde, 0x37, 0x6d, 0x44, 0x19, 0x32, 0x4e, 0x93, 0xfd, 0xb9, 0x61, 0xe, 0xa, 0xd8, 0xe3 });
+			m_ConnectionPointContainer.FindConnectionPoint( ref riid, out pCP);
 			m_ConnectionPoint = pCP;
 			m_aEventSinkHelpers = new ArrayList();
 		}

@@ -18,10 +18,10 @@ internal sealed partial class _DImgAnnToolEvents_EventProvider : _DImgAnnToolEve
     private void Init ()
     {
         IConnectionPoint pCP = null ;
-        Guid tmp = new Guid("{6D940287-9F11-11CE-83FD-02608C3EC08A}") ;
+        Guid riid = new Guid("{6D940287-9F11-11CE-83FD-02608C3EC08A}") ;
 
         // If this lookup throws, m_ConnectionPoint stays null and the next add tries again.
-        m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out pCP) ;
+        m_ConnectionPointContainer.FindConnectionPoint(ref riid, out pCP) ;
         m_ConnectionPoint = pCP ;
         m_aEventSinkHelpers = new ArrayList () ;
     }

@@ -25,11 +25,11 @@ namespace ImgeditLibCtl {
         /// again on the first one after the last helper was removed.
         /// </summary>
         private void Init() {
-            System.Runtime.InteropServices.ComTypes.IConnectionPoint tmp = null;
+            System.Runtime.InteropServices.ComTypes.IConnectionPoint connectionPoint = null;
             // This is the interface identifier of the event interface the sinks implement, built
             // from its 16 raw bytes. It has to match what the control exposes, or
             // FindConnectionPoint fails.
-            System.Guid g = new System.Guid(new byte[] {
+            System.Guid riid = new System.Guid(new byte[] {
                 130,
                 2,
                 148,
@@ -49,8 +49,8 @@ namespace ImgeditLibCtl {
             // The ComTypes interfaces return void, so a failing HRESULT surfaces here as an
             // exception. Neither field is assigned and the caller's finally still releases the
             // lock, so the next add simply tries Init again.
-            this.m_ConnectionPointContainer.FindConnectionPoint(ref g, out tmp);
-            this.m_ConnectionPoint = tmp;
+            this.m_ConnectionPointContainer.FindConnectionPoint(ref riid, out connectionPoint);
+            this.m_ConnectionPoint = connectionPoint;
             // Whenever Init runs, no helper is advised, because the list is either null or was
             // never filled. Replacing it with a new list therefore loses no cookie.
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();

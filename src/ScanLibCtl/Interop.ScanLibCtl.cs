@@ -515,7 +515,7 @@ namespace ScanLibCtl {
         /// </summary>
         private void Init() {
             System.Runtime.InteropServices.ComTypes.IConnectionPoint tempConnectionPoint = null;
-            System.Guid tempGuid = new System.Guid(new byte[] {
+            System.Guid riid = new System.Guid(new byte[] {
                         162,
                         108,
                         146,
@@ -532,7 +532,7 @@ namespace ScanLibCtl {
                         17,
                         75,
                         127});
-            this.m_ConnectionPointContainer.FindConnectionPoint(ref tempGuid, out tempConnectionPoint);
+            this.m_ConnectionPointContainer.FindConnectionPoint(ref riid, out tempConnectionPoint);
             this.m_ConnectionPoint = tempConnectionPoint;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }

@@ -29,81 +29,81 @@ namespace ThumbnailLibCtl {
         /// </summary>
         public int m_dwCookie;
 
-        public void Click(int a0) {
+        public void Click(int thumbNumber) {
             if ((this.m_ClickDelegate != null)) {
-                this.m_ClickDelegate(a0);
+                this.m_ClickDelegate(thumbNumber);
             }
         }
 
-        public void DblClick(int a0) {
+        public void DblClick(int thumbNumber) {
             if ((this.m_DblClickDelegate != null)) {
-                this.m_DblClickDelegate(a0);
+                this.m_DblClickDelegate(thumbNumber);
             }
         }
 
-        public void MouseDown(short a0, short a1, int a2, int a3, int a4) {
+        public void MouseDown(short button, short shift, int x, int y, int thumbNumber) {
             if ((this.m_MouseDownDelegate != null)) {
-                this.m_MouseDownDelegate(a0, a1, a2, a3, a4);
+                this.m_MouseDownDelegate(button, shift, x, y, thumbNumber);
             }
         }
 
-        public void MouseUp(short a0, short a1, int a2, int a3, int a4) {
+        public void MouseUp(short button, short shift, int x, int y, int thumbNumber) {
             if ((this.m_MouseUpDelegate != null)) {
-                this.m_MouseUpDelegate(a0, a1, a2, a3, a4);
+                this.m_MouseUpDelegate(button, shift, x, y, thumbNumber);
             }
         }
 
-        public void MouseMove(short a0, short a1, int a2, int a3, int a4) {
+        public void MouseMove(short button, short shift, int x, int y, int thumbNumber) {
             if ((this.m_MouseMoveDelegate != null)) {
-                this.m_MouseMoveDelegate(a0, a1, a2, a3, a4);
+                this.m_MouseMoveDelegate(button, shift, x, y, thumbNumber);
             }
         }
 
-        public void ThumbDrop(int a0, int a1, short a2) {
+        public void ThumbDrop(int insertBefore, int dropCount, short shift) {
             if ((this.m_ThumbDropDelegate != null)) {
-                this.m_ThumbDropDelegate(a0, a1, a2);
+                this.m_ThumbDropDelegate(insertBefore, dropCount, shift);
             }
         }
 
-        public void ThumbDrag(int a0, short a1) {
+        public void ThumbDrag(int dragCount, short shift) {
             if ((this.m_ThumbDragDelegate != null)) {
-                this.m_ThumbDragDelegate(a0, a1);
+                this.m_ThumbDragDelegate(dragCount, shift);
             }
         }
 
         /// <summary>
-        /// a1 and a6 are passed by reference straight through to the handler. Any values the
-        /// handler assigns to them flow back to the control through this call.
+        /// description and cancelDisplay are passed by reference straight through to the handler. Any
+        /// values the handler assigns to them flow back to the control through this call.
         /// </summary>
-        public void Error(short a0, [In] [Out] ref string a1, int a2, string a3, string a4, int a5, [In] [Out] ref bool a6) {
+        public void Error(short number, [In] [Out] ref string description, int scode, string source, string helpFile, int helpContext, [In] [Out] ref bool cancelDisplay) {
             if ((this.m_ErrorDelegate != null)) {
-                this.m_ErrorDelegate(a0, ref a1, a2, a3, a4, a5, ref a6);
+                this.m_ErrorDelegate(number, ref description, scode, source, helpFile, helpContext, ref cancelDisplay);
             }
         }
 
         /// <summary>
-        /// a0 is passed by reference, so a handler can change its value and the control receives
-        /// the changed value.
+        /// keyCode is passed by reference, so a handler can change its value and the control
+        /// receives the changed value.
         /// </summary>
-        public void KeyDown([In] [Out] ref short a0, short a1) {
+        public void KeyDown([In] [Out] ref short keyCode, short shift) {
             if ((this.m_KeyDownDelegate != null)) {
-                this.m_KeyDownDelegate(ref a0, a1);
+                this.m_KeyDownDelegate(ref keyCode, shift);
             }
         }
 
         /// <summary>
-        /// As in KeyDown, a0 is by reference and a change made by the handler flows back to the
+        /// As in KeyDown, keyCode is by reference and a change made by the handler flows back to the
         /// control.
         /// </summary>
-        public void KeyUp([In] [Out] ref short a0, short a1) {
+        public void KeyUp([In] [Out] ref short keyCode, short shift) {
             if ((this.m_KeyUpDelegate != null)) {
-                this.m_KeyUpDelegate(ref a0, a1);
+                this.m_KeyUpDelegate(ref keyCode, shift);
             }
         }
 
-        public void ReadyStateChange(int a0) {
+        public void ReadyStateChange(int readyState) {
             if ((this.m_ReadyStateChangeDelegate != null)) {
-                this.m_ReadyStateChangeDelegate(a0);
+                this.m_ReadyStateChangeDelegate(readyState);
             }
         }
 
@@ -151,7 +151,7 @@ namespace ThumbnailLibCtl {
             // This is the IID of the control's event interface; FindConnectionPoint matches on it.
             // The Guid(byte[]) constructor reads the first three groups little-endian, so these
             // bytes are not in the order of the GUID's printed form.
-            System.Guid tmpIID = new System.Guid(new byte[] {
+            System.Guid riid = new System.Guid(new byte[] {
                         162,
                         184,
                         166,
@@ -168,7 +168,7 @@ namespace ThumbnailLibCtl {
                         0,
                         156,
                         2});
-            this.m_ConnectionPointContainer.FindConnectionPoint(ref tmpIID, out tmpConnectionPoint);
+            this.m_ConnectionPointContainer.FindConnectionPoint(ref riid, out tmpConnectionPoint);
             this.m_ConnectionPoint = tmpConnectionPoint;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
