@@ -22,11 +22,11 @@ Public Class AuthenticateClient
         Dim Context As OperationContext = OperationContext.Current
         Dim Headers As MessageHeaders = Context.IncomingMessageHeaders
 
-        Dim nIndex = (From header In Headers
+        Dim nCount = (From header In Headers
                             Where header.Name = HdrName
                           Select header).Count
 
-        Return nIndex > 0
+        Return nCount > 0
     End Function
     Private Sub AssignHeader(OpertnCtxt As OperationContext)
         If OpertnCtxt IsNot Nothing Then

@@ -18,7 +18,6 @@ Public Class UserToken
     End Sub
     Private Function GetProperIpAddress() As String
         Dim IpAdd = (From address In System.Net.Dns.GetHostEntry(System.Net.Dns.GetHostName()).AddressList Where address.ToString().Split(".").Count() = 4 Select address).FirstOrDefault()
-        Dim strIpAddress = If(IpAdd Is Nothing, String.Empty, IpAdd.ToString())
-        Return strIpAddress
+        Return If(IpAdd Is Nothing, String.Empty, IpAdd.ToString())
     End Function
 End Class

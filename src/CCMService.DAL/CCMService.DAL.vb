@@ -242,14 +242,14 @@ Public Class CCMConnection
         Dim DS As New DataSet
         ' The number of RefCursor outputs bound is one less than the number of semicolons, e.g. a
         ' block with three semicolons binds two. With zero or one semicolon none is bound.
-        Dim CommaPosition As Integer = Query.Count(Function(c As Char) c = ";") - 1
+        Dim CursorCount As Integer = Query.Count(Function(c As Char) c = ";") - 1
         Try
             If gConnection.State = ConnectionState.Open Then
                 With DBCmd
                     .CommandText = Query
                     .Connection = gConnection
                     .CommandType = CommandType.Text
-                    For i As Integer = 1 To CommaPosition
+                    For i As Integer = 1 To CursorCount
                         ' All cursors share the name "RefCur". They are added in order and bound
                         ' by position, not by name.
                         .Parameters.Add("RefCur", OracleDbType.RefCursor, ParameterDirection.Output)
@@ -280,7 +280,6 @@ Public Class CCMConnection
     ''' -1 means either a closed connection or an error. Only the error case sets gcMessage.
     ''' </summary>
     Public Function LD_ExecuteQuery(ByVal pSQL As String) As Integer
-        Dim lcSQL As String = String.Empty
         Try
             If gConnection.State = ConnectionState.Open Then
                 Using cmd As New OracleCommand(pSQL, gConnection)
@@ -300,7 +299,6 @@ Public Class CCMConnection
     ''' BLOB, or NULL when the file does not exist.
     ''' </summary>
     Public Function LD_ExecuteQueryBlob(ByVal p_SQL As String, ByVal parameterName As String, ByVal FileFullname As String) As Integer
-        Dim lcSQL As String = String.Empty
         Try
             If gConnection.State = ConnectionState.Open Then
                 Using cmd As New OracleCommand(p_SQL, gConnection)
@@ -390,9 +388,9 @@ Public Class CCMConnection
                             CursorPosition(CursorPosition.Length - 1) = LP
                             .Parameters.Add(lcEmpData(0), OracleDbType.Char, 5000).Direction = ParameterDirection.Output
                         Else
-                            If lcEmpData(2).ToString = "N" Then
+                            If lcEmpData(2) = "N" Then
                                 .Parameters.Add(lcEmpData(0), OracleDbType.Decimal).Value = lcEmpData(3)
-                            ElseIf lcEmpData(2).ToString = "D" Then
+                            ElseIf lcEmpData(2) = "D" Then
                                 .Parameters.Add(lcEmpData(0), OracleDbType.Date).Value = lcEmpData(3)
                             Else
                                 .Parameters.Add(lcEmpData(0), OracleDbType.Char).Value = lcEmpData(3)
@@ -534,9 +532,9 @@ Public Class CCMConnection
                         If lcEmpData(1) = "O" Then
                             .Parameters.Add(lcEmpData(0), OracleDbType.Char, 5000).Direction = ParameterDirection.Output
                         Else
-                            If lcEmpData(2).ToString = "N" Then
+                            If lcEmpData(2) = "N" Then
                                 .Parameters.Add(lcEmpData(0), OracleDbType.Decimal).Value = lcEmpData(3)
-                            ElseIf lcEmpData(2).ToString = "D" Then
+                            ElseIf lcEmpData(2) = "D" Then
                                 .Parameters.Add(lcEmpData(0), OracleDbType.Date).Value = lcEmpData(3)
                             Else
                                 .Parameters.Add(lcEmpData(0), OracleDbType.Char).Value = lcEmpData(3)

@@ -50,8 +50,7 @@ Public Class LoginDetails
     End Function
 
     Public Function CCMDisConnect() As Boolean
-        Dim blnCCMRes As Boolean = Connection.LD_Disconnect
-        Return blnCCMRes
+        Return Connection.LD_Disconnect
     End Function
 
     ''' <summary>

@@ -54,7 +54,6 @@ Public Class XMLOperation
     Public Function WriteDataSetAsXml(ByVal pMultipleSql As ArrayList, ByRef pcErrorMsg As String, _
                                         Optional pcXmlFileName As String = "") As Tuple(Of String, Boolean)
         pcXmlFileName = IIf(pcXmlFileName.Equals(String.Empty), Guid.NewGuid.ToString, pcXmlFileName)
-        Dim lcFullFilePath As String = System.IO.Path.Combine(XmlDirectory, pcXmlFileName)
         Dim dst As Tuple(Of DataSet, Boolean) = Connection.LD_DataSet(pMultipleSql)
         pcErrorMsg = Connection.gcMessage
         Return New Tuple(Of String, Boolean)(WriteDataSetAsXml(dst.Item1, pcXmlFileName).Item1, dst.Item2)

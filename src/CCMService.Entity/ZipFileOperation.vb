@@ -96,8 +96,7 @@ Public Class ZipFileOperation
         If Not oProcResult.Item1 Is Nothing Then
             Dim poResult As Tuple(Of String, Boolean) = moXmlOp.WriteDataSetAsXml(oProcResult.Item1, pcXmlFileName)
 
-            Dim oCreateArchFileData As ZipFileDetail = CreatingArchiveFile(poResult, pcZipFileName, ReqIdentity)
-            Return oCreateArchFileData
+            Return CreatingArchiveFile(poResult, pcZipFileName, ReqIdentity)
         End If
 
     End Function
@@ -132,8 +131,7 @@ Public Class ZipFileOperation
     Private Function CreatingArchiveFile(ByVal ResultAsXml As Tuple(Of String, Boolean), _
                                       ByVal pcZipFileName As String, ByVal ReqIdentity As RequestIdentity) As ZipFileDetail
         If ResultAsXml.Item2 = False Then
-            Dim poRetZipFile As New ZipFileDetail(pcZipFileName)
-            Return poRetZipFile
+            Return New ZipFileDetail(pcZipFileName)
         Else
             Dim pcXMLFileName As String = ResultAsXml.Item1
             Dim strLog As String = String.Format("CreatingArchive {0} from xmlFile {1}", pcZipFileName, pcXMLFileName)
