@@ -31,51 +31,52 @@ public sealed class _DImgAnnToolEvents_SinkHelper : _DImgAnnToolEvents
         if (m_ClickDelegate != null) { m_ClickDelegate() ;  return ; } ;
     }
 
-    public void MouseDown (short a, short b, int c, int d)
+    public void MouseDown (short Button, short Shift, int X, int Y)
     {
-        if (m_MouseDownDelegate != null) { m_MouseDownDelegate(a, b, c, d) ;  return ; } ;
+        if (m_MouseDownDelegate != null) { m_MouseDownDelegate(Button, Shift, X, Y) ;  return ; } ;
     }
 
-    public void MouseMove (short a, short b, int c, int d)
+    public void MouseMove (short Button, short Shift, int X, int Y)
     {
-        if (m_MouseMoveDelegate != null) { m_MouseMoveDelegate(a, b, c, d) ;  return ; } ;
+        if (m_MouseMoveDelegate != null) { m_MouseMoveDelegate(Button, Shift, X, Y) ;  return ; } ;
     }
 
-    public void MouseUp (short a, short b, int c, int d)
+    public void MouseUp (short Button, short Shift, int X, int Y)
     {
-        if (m_MouseUpDelegate != null) { m_MouseUpDelegate(a, b, c, d) ;  return ; } ;
-    }
-
-    /// <summary>
-    /// a is passed by ref, so whatever the handler writes into it is what this method leaves in a.
-    /// </summary>
-    public void KeyDown (ref short a, short b)
-    {
-        if (m_KeyDownDelegate != null) { m_KeyDownDelegate(ref a, b) ;  return ; } ;
-    }
-
-    public void KeyPress (ref short a)
-    {
-        if (m_KeyPressDelegate != null) { m_KeyPressDelegate(ref a) ;  return ; } ;
-    }
-
-    public void KeyUp (ref short a, short b)
-    {
-        if (m_KeyUpDelegate != null) { m_KeyUpDelegate(ref a, b) ;  return ; } ;
+        if (m_MouseUpDelegate != null) { m_MouseUpDelegate(Button, Shift, X, Y) ;  return ; } ;
     }
 
     /// <summary>
-    /// b and g are passed by ref, so values the handler writes into them are left in them when this
-    /// returns.
+    /// KeyCode is passed by ref, so whatever the handler writes into it is what this method leaves
+    /// in KeyCode.
     /// </summary>
-    public void Error (short a, [In, Out] ref string b, int c, string d, string e, int f, ref bool g)
+    public void KeyDown (ref short KeyCode, short Shift)
     {
-        if (m_ErrorDelegate != null) { m_ErrorDelegate(a, ref b, c, d, e, f, ref g) ;  return ; } ;
+        if (m_KeyDownDelegate != null) { m_KeyDownDelegate(ref KeyCode, Shift) ;  return ; } ;
     }
 
-    public void ReadyStateChange (int a)
+    public void KeyPress (ref short KeyAscii)
     {
-        if (m_ReadyStateChangeDelegate != null) { m_ReadyStateChangeDelegate(a) ;  return ; } ;
+        if (m_KeyPressDelegate != null) { m_KeyPressDelegate(ref KeyAscii) ;  return ; } ;
+    }
+
+    public void KeyUp (ref short KeyCode, short Shift)
+    {
+        if (m_KeyUpDelegate != null) { m_KeyUpDelegate(ref KeyCode, Shift) ;  return ; } ;
+    }
+
+    /// <summary>
+    /// Description and CancelDisplay are passed by ref, so values the handler writes into them are
+    /// left in them when this returns.
+    /// </summary>
+    public void Error (short Number, [In, Out] ref string Description, int Scode, string Source, string HelpFile, int HelpContext, ref bool CancelDisplay)
+    {
+        if (m_ErrorDelegate != null) { m_ErrorDelegate(Number, ref Description, Scode, Source, HelpFile, HelpContext, ref CancelDisplay) ;  return ; } ;
+    }
+
+    public void ReadyStateChange (int ReadyState)
+    {
+        if (m_ReadyStateChangeDelegate != null) { m_ReadyStateChangeDelegate(ReadyState) ;  return ; } ;
     }
 
     internal _DImgAnnToolEvents_SinkHelper ()
